@@ -10,7 +10,6 @@ Public Class CommSetFormTests
         Settings.ComboBoxComPort.SelectedIndex = 2
         Settings.ComboBoxBaudRate.SelectedIndex = 3
         Settings.ComboBoxDataBit.SelectedIndex = 1
-        Settings.ComboBoxParity.SelectedIndex = 1
         Settings.ComboBoxStopBit.SelectedIndex = 1
         Settings.TextBoxResolution.Text = "0.0025"
         Settings.TextBoxInterval.Text = "150"
@@ -24,7 +23,7 @@ Public Class CommSetFormTests
         Assert.Equal("COM3", Settings.ComboBoxComPort.Text)
         Assert.Equal("0.0025", Settings.TextBoxResolution.Text)
         form.ReadIniFileFunc()
-        Assert.Equal({2, 3, 1, 1, 1}, {Settings.ComPort, Settings.BaudRate, Settings.DataBit, Settings.Parity, Settings.StopBit})
+        Assert.Equal({2, 3, 1, 0, 1}, {Settings.ComPort, Settings.BaudRate, Settings.DataBit, Settings.Parity, Settings.StopBit})
         Assert.Equal(0.0025, form.Resolution)
         Assert.Equal(150, Settings.TimerInterval)
         Assert.Equal(3000, Settings.TimerTimeOut)

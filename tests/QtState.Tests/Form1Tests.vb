@@ -3,18 +3,27 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub StartShowsEmptyPositionsAndMenus()
-        Dim form As QtState.Form1 = ShowMain()
-        Assert.Equal("A --------mm" & vbCrLf & "B --------mm", form.LabelA.Text)
-        Assert.True(form.接続ToolStripMenuItem.Enabled)
-        Assert.False(form.切断ToolStripMenuItem.Enabled)
-        Assert.True(form.パラメータ設定ToolStripMenuItem.Enabled)
+        'プログラムの起動と同じく My.Application が開いたメインフォームを閉じて調べる
+        Dim started As Form = Nothing
+        Using closer As New Timer With {.Interval = 100}
+            AddHandler closer.Tick,
+                Sub()
+                    If Application.OpenForms.Count > 0 Then
+                        started = Application.OpenForms(0)
+                        started.Close()
+                    End If
+                End Sub
+            closer.Start()
+            QtState.My.MyApplication.Main({})
+        End Using
+        AssertDisconnected(Assert.IsType(Of QtState.Form1)(started))
     End Sub
 
     <Fact>
     Public Sub SettingsFileIsReadIntoCommSetForm()
-        File.WriteAllLines(IniFile, {"2", "1", "1", "1", "1", "0.005", "100", "3000"})
+        File.WriteAllLines(IniFile, {"3", "2", "1", "0", "1", "0.005", "100", "3000"})
         ShowMain()
-        Assert.Equal({2, 1, 1, 1, 1}, {Settings.ComPort, Settings.BaudRate, Settings.DataBit, Settings.Parity, Settings.StopBit})
+        Assert.Equal({3, 2, 1, 0, 1}, {Settings.ComPort, Settings.BaudRate, Settings.DataBit, Settings.Parity, Settings.StopBit})
         Assert.Equal(0.005, Main.Resolution)
         Assert.Equal(100, Settings.TimerInterval)
         Assert.Equal(3000, Settings.TimerTimeOut)

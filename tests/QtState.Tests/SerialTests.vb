@@ -36,13 +36,6 @@ Public Class SerialTests
         Return form
     End Function
 
-    Private Shared Sub AssertDisconnected(ByVal form As QtState.Form1)
-        Assert.Equal("A --------mm" & vbCrLf & "B --------mm", form.LabelA.Text)
-        Assert.True(form.接続ToolStripMenuItem.Enabled)
-        Assert.False(form.切断ToolStripMenuItem.Enabled)
-        Assert.True(form.パラメータ設定ToolStripMenuItem.Enabled)
-    End Sub
-
     <Fact>
     Public Sub LivePositionIsShown()
         Dim device As New Device("+00123456,-00078900")
