@@ -20,10 +20,14 @@ Public Class SerialTests
             Using client As Net.Sockets.TcpClient = _listener.AcceptTcpClient()
                 Dim reader As New StreamReader(client.GetStream())
                 Dim writer As New StreamWriter(client.GetStream()) With {.AutoFlush = True}
-                Do While reader.ReadLine() = "Q:1"
-                    Queries += 1
-                    If Reply IsNot Nothing Then writer.Write(Reply & vbCrLf)
-                Loop
+                Try
+                    Do While reader.ReadLine() = "Q:1"
+                        Queries += 1
+                        If Reply IsNot Nothing Then writer.Write(Reply & vbCrLf)
+                    Loop
+                Catch ex As IOException
+                    '切断の時にリセットされることがある
+                End Try
             End Using
             _listener.Stop()
             Closed = True
