@@ -38,9 +38,10 @@ Namespace Global.System.IO.Ports
             If String.IsNullOrEmpty(endPoint) Then
                 Throw New IOException(PortName & " がありません")
             End If
+            Dim colon As Integer = endPoint.LastIndexOf(":"c)
             Dim client As New System.Net.Sockets.TcpClient()
             Try
-                client.Connect(endPoint.Substring(0, endPoint.LastIndexOf(":"c)), CInt(endPoint.Substring(endPoint.LastIndexOf(":"c) + 1)))
+                client.Connect(endPoint.Substring(0, colon), CInt(endPoint.Substring(colon + 1)))
             Catch ex As System.Net.Sockets.SocketException
                 client.Close()
                 Throw New IOException(PortName & " を開けません", ex)

@@ -5,16 +5,16 @@ Public Class CommSetFormTests
     Public Sub SavedChoicesAreReadBack()
         Dim form As QtState.Form1 = ShowMain()
         form.パラメータ設定ToolStripMenuItem.PerformClick()
-        Assert.Equal("COM1", Settings.ComboBoxComPort.Text)
-        Assert.Equal("0.001", Settings.TextBoxResolution.Text)
-        Settings.ComboBoxComPort.SelectedIndex = 2
-        Settings.ComboBoxBaudRate.SelectedIndex = 3
-        Settings.ComboBoxDataBit.SelectedIndex = 1
-        Settings.ComboBoxStopBit.SelectedIndex = 1
-        Settings.TextBoxResolution.Text = "0.0025"
-        Settings.TextBoxInterval.Text = "150"
-        Settings.TextBoxTimeOut.Text = "3000"
         Dim screen As QtState.CommSetForm = Settings
+        Assert.Equal("COM1", screen.ComboBoxComPort.Text)
+        Assert.Equal("0.001", screen.TextBoxResolution.Text)
+        screen.ComboBoxComPort.SelectedIndex = 2
+        screen.ComboBoxBaudRate.SelectedIndex = 3
+        screen.ComboBoxDataBit.SelectedIndex = 1
+        screen.ComboBoxStopBit.SelectedIndex = 1
+        screen.TextBoxResolution.Text = "0.0025"
+        screen.TextBoxInterval.Text = "150"
+        screen.TextBoxTimeOut.Text = "3000"
         screen.ButtonSave.PerformClick()
         Assert.True(WaitFor(Function() screen.IsDisposed))
 
