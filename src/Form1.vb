@@ -35,7 +35,9 @@ Public Class Form1
         End If
 
         '計算でフォントを求めているので、メイリオを使わないとうまくいかないような
+        Dim oldFont As Font = Me.LabelA.Font
         Me.LabelA.Font = New Font("ＭＳ ゴシック", dFontSize)
+        oldFont.Dispose()
 
     End Sub
 
@@ -47,7 +49,7 @@ Public Class Form1
         ' The title-bar close button and Alt+F4 send the same command, so they are confirmed too.
         ' Answering No drops the message and the window stays open.
         If m.Msg = WM_SYSCOMMAND And
-            m.WParam.ToInt32() = SC_CLOSE Then
+            (m.WParam.ToInt32() And &HFFF0) = SC_CLOSE Then
             '閉じるメニューが選択された時の処理
             Dim result As DialogResult = MessageBox.Show("終了します。よろしいですか？", _
                                                          "QT座標表示",
@@ -105,17 +107,20 @@ Public Class Form1
             bRecv = True
 
         Catch ex As Exception
-            ' A failed read tears everything down the same way as Disconnect.
-            Timer1.Enabled = False
-            bRecv = False
-            If _com.IsOpen Then
-                _com.Close()
-            End If
-            接続ToolStripMenuItem.Enabled = True
-            切断ToolStripMenuItem.Enabled = False
-            パラメータ設定ToolStripMenuItem.Enabled = True
-            Me.LabelA.Text = "A --------mm" & vbNewLine & "B --------mm"
-            MessageBox.Show("受信エラーです" & vbNewLine & "通信を切断します", "QT座標表示", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            ' A failed read tears everything down the same way as Disconnect, on the UI thread
+            ' after this receive event has returned.
+            Me.BeginInvoke(Sub()
+                Timer1.Enabled = False
+                bRecv = False
+                If _com.IsOpen Then
+                    _com.Close()
+                End If
+                接続ToolStripMenuItem.Enabled = True
+                切断ToolStripMenuItem.Enabled = False
+                パラメータ設定ToolStripMenuItem.Enabled = True
+                Me.LabelA.Text = "A --------mm" & vbNewLine & "B --------mm"
+                MessageBox.Show("受信エラーです" & vbNewLine & "通信を切断します", "QT座標表示", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            End Sub)
         End Try
     End Sub
 
@@ -168,6 +173,9 @@ Public Class Form1
             End If
 
         Catch ex As Exception
+            If CommSetForm.ReadFile IsNot Nothing Then
+                CommSetForm.ReadFile.Close()
+            End If
             MessageBox.Show("設定ファイルが開けません", "QT座標表示", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         End Try
     End Sub

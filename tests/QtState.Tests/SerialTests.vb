@@ -76,8 +76,14 @@ Public Class SerialTests
     Public Sub ShortReplyDisconnects()
         Dim device As New Device("+00123456")
         Dim form As QtState.Form1 = Nothing
-        Assert.Equal("受信エラーです" & vbNewLine & "通信を切断します", Answer(DialogResult.OK, Sub() form = Connect()))
-        AssertDisconnected(form)
+        'コントロールに触るのはUIスレッドだけ(ほかのスレッドからは例外にする)
+        Control.CheckForIllegalCrossThreadCalls = True
+        Try
+            Assert.Equal("受信エラーです" & vbNewLine & "通信を切断します", Answer(DialogResult.OK, Sub() form = Connect()))
+            AssertDisconnected(form)
+        Finally
+            Control.CheckForIllegalCrossThreadCalls = False
+        End Try
         Assert.True(WaitFor(Function() device.Closed))
     End Sub
 
